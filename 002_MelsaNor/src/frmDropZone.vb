@@ -496,7 +496,8 @@ Public Class frmDropZone
         If Not m_ThreadList.Item(0) Is Nothing Then
             If CType(m_ThreadList.Item(0), Thread).IsAlive Then
                 m_ThreadList.Item(0) = Nothing
-                Show_Result()
+                ' Raised on the worker thread: the form is hidden and shown on its own thread.
+                Me.Invoke(New MethodInvoker(AddressOf Show_Result))
             End If
         End If
     End Sub

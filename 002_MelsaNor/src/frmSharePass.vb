@@ -162,7 +162,7 @@ Public Class frmSharePass
                 If Xml.XmlAdd(XmlInfo) Then
                     MsgBox(Replace(Replace(LoadAString(578), "%desc", Trim(txtdesc.Text), 1, -1, CompareMethod.Text), "%username", szUserName, 1, -1, CompareMethod.Text), vbInformation, LoadAString(318))
                 Else
-                    MsgBox(Replace(LoadAString(578), "%desc", Trim(txtdesc.Text), 1, -1, CompareMethod.Text), vbCritical, LoadAString(301))
+                    MsgBox(Replace(LoadAString(573), "%desc", Trim(txtdesc.Text), 1, -1, CompareMethod.Text), vbCritical, LoadAString(301))
                 End If
                 cmdClear_Click(Nothing, Nothing)
                 Xml.XmlMenuItem()
