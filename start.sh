@@ -3,7 +3,7 @@
 set -euo pipefail
 cd "$(dirname "$0")"
 stubs/shell32/build.sh
-dotnet build 002_MelsaNor/src -nologo -v q
+dotnet build 002_MelsaNor/src -nologo -v q -clp:ErrorsOnly
 python3 stubs/server/server.py 8731 1.0.0 &
 trap "kill $!" EXIT
 root=$PWD

@@ -625,6 +625,7 @@ Public Class frmDropZone
     'Check If File/Folder is Windows Folder
     Private Function IsWindowFolder(ByVal FileName As String) As Boolean
         Dim len_arry As Integer = Len(UCase(Environment.GetEnvironmentVariable("WINDIR")))
+        If len_arry = 0 Then Return False ' no such folder (Mono), which Left(FileName, 0) would match
         If Not UCase(Environment.GetEnvironmentVariable("WINDIR")) = Microsoft.VisualBasic.Left(UCase(FileName), len_arry) Then
             Return False
         End If
@@ -633,6 +634,7 @@ Public Class frmDropZone
 
     Private Function IsProgramFolder(ByVal FileName As String) As Boolean
         Dim len_arry As Integer = Len(UCase(Environment.GetFolderPath(System.Environment.SpecialFolder.ProgramFiles)))
+        If len_arry = 0 Then Return False
         If Not UCase(Environment.GetFolderPath(System.Environment.SpecialFolder.ProgramFiles)) = Microsoft.VisualBasic.Left(UCase(FileName), len_arry) Then
             Return False
         End If

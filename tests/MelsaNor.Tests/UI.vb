@@ -94,12 +94,68 @@ Public MustInherit Class ProgramTest
         login.Show()
         login.txtpass.Text = pass
         Run(Sub() login.cmdOK.PerformClick())
-        Assert.True(frm_DropZone.Visible)
+        Assert.True(frm_DropZone.Visible, String.Join("/", Messages) & AppDomain.CurrentDomain.BaseDirectory)
     End Sub
 
     Protected Function MakeFile(ByVal name As String, ByVal text As String) As String
         Dim fullName As String = Path.Combine(Work, name)
         File.WriteAllText(fullName, text)
         Return fullName
+    End Function
+End Class
+
+''' <summary>
+''' Tests of the main window, logged in with the login passphrase.
+''' </summary>
+Public MustInherit Class DropZoneTest
+    Inherits ProgramTest
+
+    Public Sub New()
+        LogIn("loginpass1")
+    End Sub
+
+    ''' <summary>
+    ''' Puts a file in the list as the Add File dialog and a drop do.
+    ''' </summary>
+    Protected Function Add(ByVal fileName As String) As Boolean
+        Return CallPrivate(frm_DropZone, "lvwEncDec_Insert", fileName, True)
+    End Function
+
+    Protected Function Rows() As String
+        Return String.Join(",", frm_DropZone.lvwEncDec.Items.Cast(Of ListViewItem).Select(Function(i) i.Text))
+    End Function
+
+    ''' <summary>
+    ''' Runs start (a click that starts an operation) and waits for the results window, which
+    ''' closeResults reads and closes; returns when the main window is back.
+    ''' </summary>
+    Protected Sub Operate(ByVal start As Action, ByVal closeResults As Action(Of frmSummary))
+        Dim closed As Boolean = False
+        Run(Sub()
+                start()
+                WaitFor(Function() closed AndAlso frm_DropZone.Visible)
+            End Sub, , Sub(f)
+                           If TypeOf f Is frmSummary AndAlso Not closed Then
+                               closed = True
+                               closeResults(f)
+                           End If
+                       End Sub)
+    End Sub
+
+    ''' <summary>
+    ''' Starts with the login passphrase and closes the results; returns their rows.
+    ''' </summary>
+    Protected Function Start() As String
+        Dim result As String = ""
+        Operate(Sub() frm_DropZone.btnOperation.PerformClick(), Sub(summary)
+                                                                    result = ResultRows(summary)
+                                                                    summary.cmdExit1.PerformClick()
+                                                                End Sub)
+        Return result
+    End Function
+
+    Protected Function ResultRows(ByVal summary As frmSummary) As String
+        Return String.Join(",", summary.LV_Success.Items.Cast(Of ListViewItem).Select(Function(i) "ok " & i.Text & " " & Path.GetFileName(i.SubItems(1).Text)).Concat( _
+                                summary.LV_Fail.Items.Cast(Of ListViewItem).Select(Function(i) "failed " & i.Text & " " & Path.GetFileName(i.SubItems(1).Text))))
     End Function
 End Class
