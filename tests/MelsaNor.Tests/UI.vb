@@ -63,6 +63,7 @@ End Module
 ''' Each test starts as Sub Main leaves the program, in a folder with none of its files.
 ''' </summary>
 Public MustInherit Class ProgramTest
+    Implements IDisposable
     Protected ReadOnly Dir As String = Application.StartupPath
     Protected ReadOnly Work As String = Path.Combine(Path.GetTempPath(), "melsanor-test")
 
@@ -73,6 +74,11 @@ Public MustInherit Class ProgramTest
         If Directory.Exists(Work) Then Directory.Delete(Work, True)
         Directory.CreateDirectory(Work)
         Messages.Clear()
+        ' A new process would have new shared progress controls; a test that ended the program disposed them.
+        For Each name As String In {"pbProgress", "lblProgress"}
+            Dim field As FieldInfo = GetType(frmDropZone).GetField(name, BindingFlags.NonPublic Or BindingFlags.Static)
+            If CType(field.GetValue(Nothing), Control).IsDisposed Then field.SetValue(Nothing, Activator.CreateInstance(field.FieldType))
+        Next
         KillLibraryA()
         KillLicense()
         szUserName = "tester"
@@ -83,6 +89,12 @@ Public MustInherit Class ProgramTest
         frm_DropZone = New frmDropZone
         frm_Summary = New frmSummary
         sharepass = ""
+    End Sub
+
+    Public Sub Dispose() Implements IDisposable.Dispose
+        For Each f As Form In Application.OpenForms.Cast(Of Form).ToArray()
+            f.Dispose()
+        Next
     End Sub
 
     ''' <summary>
