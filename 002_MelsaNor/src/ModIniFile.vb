@@ -16,7 +16,8 @@ Module ModIniFile
     Public Function GetLanguage() As String
         If FileExists(IniFile) Then
             For Each line As String In File.ReadAllLines(IniFile)
-                If line.StartsWith("Language=") AndAlso Trim(Mid(line, 10)) <> "" Then Return Trim(Mid(line, 10))
+                Dim slcid As String = Trim(Mid(line, 10))
+                If line.StartsWith("Language=") AndAlso slcid <> "" Then Return slcid
             Next
         End If
         Return "0409"

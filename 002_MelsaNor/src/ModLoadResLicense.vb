@@ -8,6 +8,7 @@ Module ModLoadResLicense
     ''' </summary>
     Private StrTable As Hashtable
     Private LicTable As Hashtable
+    Private ProgramStrings As New Resources.ResourceManager("MelsaNor.Resources", GetType(ModLoadResLicense).Assembly)
 
     ''' <summary>
     ''' The entries of the file whose names start with Prefix, by the rest of their names. A
@@ -53,7 +54,7 @@ Module ModLoadResLicense
     ''' its web addresses.
     ''' </summary>
     Public Function LoadResString(ByVal id As Integer) As String
-        Return New Resources.ResourceManager("MelsaNor.Resources", GetType(ModLoadResLicense).Assembly).GetString(CStr(id)) & ""
+        Return ProgramStrings.GetString(CStr(id)) & ""
     End Function
 
     Public Sub KillLibraryA()
