@@ -197,7 +197,7 @@ Public Class clsXML
     ''' </summary>
     Private Sub menuitems_click(ByVal sender As System.Object, ByVal e As System.EventArgs)
         Dim Index As Integer = 1
-        Dim Total As Integer = XmlTotalNode()
+        Dim Total As Integer = frm_DropZone.mnuSharePass.MenuItems.Count
         For Index = 1 To Total
             If sender Is menuitem(Index) Then
                 frm_DropZone.mnuLogin.Checked = False

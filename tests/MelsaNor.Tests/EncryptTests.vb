@@ -61,6 +61,30 @@ Public Class EncryptTests
     End Sub
 
     <Fact>
+    Public Sub Job16_AnEntryOfAnotherLoginPassphraseStaysHiddenAndTheChosenOneRuns()
+        Dim login As String = myPassForShare
+        Dim store As New clsXML
+        store.XmlCreate()
+        myPassForShare = "otherlogin1"
+        store.XmlAdd(New clsXML.XmlInfo With {.JobID = 1, .JobName = "old", .JobPass = "oldpass1"})
+        myPassForShare = login
+        store.XmlAdd(New clsXML.XmlInfo With {.JobID = 2, .JobName = "team", .JobPass = "teampass1"})
+        store.XmlMenuItem()
+        Assert.Equal(1, frm_DropZone.mnuSharePass.MenuItems.Count)
+        Dim plain As String = MakeFile("a.txt", "secret text")
+        Add(plain)
+        Dim seen As String = ""
+        Operate(Sub() frm_DropZone.mnuSharePass.MenuItems(0).PerformClick(), Sub(summary)
+                                                                                  seen = ResultRows(summary)
+                                                                                  summary.Close()
+                                                                              End Sub)
+        Assert.Equal("ok Encrypt a.txt.enx", seen)
+        mypass = "teampass1"
+        Add(plain & ".enx")
+        Assert.Equal("ok Decrypt a.txt", Start())
+    End Sub
+
+    <Fact>
     Public Sub Job17_ResultsWindowOpensOnFailuresAndClosesBackToAnEmptyList()
         Dim plain As String = MakeFile("a.txt", "plain")
         Add(plain)
