@@ -8,8 +8,10 @@ Public Class clsEncDec
     End Enum
 
     ''' <summary>
-    ''' Encrypted at the head of every .enx file: a file whose first block does not decrypt to it
-    ''' was made under another passphrase.
+    ''' Encrypted at the head of every .enx file, behind one block of random bytes, so that no two
+    ''' files share cipher text though key and IV are the same (files made before that block start
+    ''' with the mark): a file whose first two blocks do not decrypt to it was made under another
+    ''' passphrase.
     ''' </summary>
     Private Shared ReadOnly FileMark() As Byte = Text.Encoding.ASCII.GetBytes("MelsaNor.enx.v01")
 
@@ -37,6 +39,9 @@ Public Class clsEncDec
                     Dim fsOut As New FileStream(strOutputFile, FileMode.Create, FileAccess.Write)
                     bCreated = True
                     Using cs As New CryptoStream(fsOut, aes.CreateEncryptor(bytKey, bytIV), CryptoStreamMode.Write)
+                        Dim salt(FileMark.Length - 1) As Byte
+                        RandomNumberGenerator.Create().GetBytes(salt)
+                        cs.Write(salt, 0, salt.Length)
                         cs.Write(FileMark, 0, FileMark.Length)
                         CopyStream(fsIn, cs, fsIn, strStatus)
                     End Using
@@ -44,6 +49,7 @@ Public Class clsEncDec
                     Using cs As New CryptoStream(fsIn, aes.CreateDecryptor(bytKey, bytIV), CryptoStreamMode.Read)
                         Dim mark(FileMark.Length - 1) As Byte
                         cs.Read(mark, 0, mark.Length)
+                        If Convert.ToBase64String(mark) <> Convert.ToBase64String(FileMark) Then cs.Read(mark, 0, mark.Length)
                         If Convert.ToBase64String(mark) <> Convert.ToBase64String(FileMark) Then Throw New CryptographicException
                         Using fsOut As New FileStream(strOutputFile, FileMode.Create, FileAccess.Write)
                             bCreated = True

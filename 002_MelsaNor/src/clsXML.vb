@@ -139,7 +139,7 @@ Public Class clsXML
                     If Not Doc_Reader Is Nothing Then
                         If EncDec.DecryptString128Bit(Trim(Doc_Reader.SelectSingleNode("Pass").InnerXml), myPassForShare & SECERT_KEY) <> "" Then
                             menuitem(Index) = New MenuItem
-                            menuitem(Index).Text = Trim(Doc_Reader.SelectSingleNode("JobName").InnerXml)
+                            menuitem(Index).Text = Trim(Doc_Reader.SelectSingleNode("JobName").InnerText)
                             frm_DropZone.mnuSharePass.MenuItems.Add(menuitem(Index))
                             AddHandler menuitem(Index).Click, AddressOf menuitems_click
                             If Doc_Reader.SelectSingleNode("Default").InnerXml = "1" Then
@@ -148,7 +148,7 @@ Public Class clsXML
                                 ' clears Default on every other job on disk, though this pass may
                                 ' still tick several entries.
                                 If FirsTime Then
-                                    XmlCheckDefault(Trim(Doc_Reader.SelectSingleNode("JobName").InnerXml))
+                                    XmlCheckDefault(Trim(Doc_Reader.SelectSingleNode("JobName").InnerText))
                                     FirsTime = False
                                 End If
                             End If
@@ -176,7 +176,7 @@ Public Class clsXML
             Dim Doc_List As Xml.XmlNodeList = Doc.SelectNodes("//Job")
             For Each Doc_Reader In Doc_List
                 If Not Doc_Reader Is Nothing Then
-                    If Trim(Doc_Reader.SelectSingleNode("JobName").InnerXml) = JobNama Then
+                    If Trim(Doc_Reader.SelectSingleNode("JobName").InnerText) = JobNama Then
                         Doc_Reader.SelectSingleNode("Default").InnerText = "1"
                     Else
                         Doc_Reader.SelectSingleNode("Default").InnerText = "0"
@@ -246,7 +246,7 @@ Public Class clsXML
             For Each Doc_Reader In Doc_List
                 If Not Doc_Reader Is Nothing Then
                     If EncDec.DecryptString128Bit(Trim(Doc_Reader.SelectSingleNode("Pass").InnerXml), myPassForShare & SECERT_KEY) <> "" Then
-                        Dim ListViewItem_Share As New ListViewItem(Doc_Reader.SelectSingleNode("JobName").InnerXml)
+                        Dim ListViewItem_Share As New ListViewItem(Doc_Reader.SelectSingleNode("JobName").InnerText)
                         ListViewItem_Share.SubItems.Add(EncDec.DecryptString128Bit(Trim(Doc_Reader.SelectSingleNode("Pass").InnerXml), myPassForShare & SECERT_KEY))
                         ListViewItem_Share.SubItems.Add(Doc_Reader.Attributes("ID").Value)
                         If Doc_Reader.SelectSingleNode("Default").InnerXml = "1" Then
@@ -332,7 +332,7 @@ Public Class clsXML
             Dim Doc_List As Xml.XmlNodeList = Doc.SelectNodes("//Job")
             For Each Doc_Reader In Doc_List
                 If Not Doc_Reader Is Nothing Then
-                    If Trim(Doc_Reader.SelectSingleNode("JobName").InnerXml) = JobName Then
+                    If Trim(Doc_Reader.SelectSingleNode("JobName").InnerText) = JobName Then
                         Result = True
                         Exit For
                     End If
@@ -357,7 +357,7 @@ Public Class clsXML
             Dim Doc_List As Xml.XmlNodeList = Doc.SelectNodes("//Job")
             For Each Doc_Reader In Doc_List
                 If Not Doc_Reader Is Nothing Then
-                    If Trim(Doc_Reader.SelectSingleNode("JobName").InnerXml) = JobName Then
+                    If Trim(Doc_Reader.SelectSingleNode("JobName").InnerText) = JobName Then
                         Pass = Trim(Doc_Reader.SelectSingleNode("Pass").InnerXml)
                         Exit For
                     End If
@@ -382,7 +382,7 @@ Public Class clsXML
             With xmlTW
                 .Indentation = 4
                 .IndentChar = " "
-                .Formatting = .Indentation
+                .Formatting = Xml.Formatting.Indented
                 .WriteStartDocument()
                 .WriteComment("Please DO NOT modify, alter or delete any information in this file! ")
                 .WriteComment("If you do, we are not responsible for the any risk that will happen!! ")
@@ -451,7 +451,7 @@ Public Class clsXML
                         ReDim Preserve ccc(Total)
                         ReDim Preserve ddd(Total)
                         aaa(Total) = Doc_Reader.Attributes("ID").Value
-                        bbb(Total) = Doc_Reader.SelectSingleNode("JobName").InnerXml
+                        bbb(Total) = Doc_Reader.SelectSingleNode("JobName").InnerText
                         ccc(Total) = EncDec.DecryptString128Bit(Trim(Doc_Reader.SelectSingleNode("Pass").InnerXml), SECERT_KEY)
                         ddd(Total) = Doc_Reader.SelectSingleNode("Default").InnerXml
                     End If
@@ -461,7 +461,7 @@ Public Class clsXML
                 With xmlTW
                     .Indentation = 4
                     .IndentChar = " "
-                    .Formatting = .Indentation
+                    .Formatting = Xml.Formatting.Indented
                     .WriteStartDocument()
                     .WriteComment("Please DO NOT modify, alter or delete any information in this file! ")
                     .WriteComment("If you do, we are not responsible for the any risk that will happen!! ")
@@ -541,7 +541,7 @@ Public Class clsXML
                         ReDim Preserve ccc(Total)
                         ReDim Preserve ddd(Total)
                         aaa(Total) = Doc_Reader.Attributes("ID").Value
-                        bbb(Total) = Doc_Reader.SelectSingleNode("JobName").InnerXml
+                        bbb(Total) = Doc_Reader.SelectSingleNode("JobName").InnerText
                         ' Old values are decrypted with the current password and re-encrypted
                         ' further down with strNewPass.
                         ccc(Total) = EncDec.DecryptString128Bit(Trim(Doc_Reader.SelectSingleNode("Pass").InnerXml), strCurrentPass & SECERT_KEY)
@@ -553,7 +553,7 @@ Public Class clsXML
                 With xmlTW
                     .Indentation = 4
                     .IndentChar = " "
-                    .Formatting = .Indentation
+                    .Formatting = Xml.Formatting.Indented
                     .WriteStartDocument()
                     .WriteComment("Please DO NOT modify, alter or delete any information in this file! ")
                     .WriteComment("If you do, we are not responsible for the any risk that will happen!! ")

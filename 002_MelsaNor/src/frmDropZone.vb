@@ -59,7 +59,7 @@ Public Class frmDropZone
 
 
     Private Declare Function StrFormatByteSize Lib "shlwapi.dll" _
-    Alias "StrFormatByteSizeA" (ByVal dw As Integer, _
+    Alias "StrFormatByteSize64A" (ByVal dw As Long, _
                                 ByVal szBuf As String, _
                                 ByVal uiBufSize As Integer) As Integer
     Private Declare Auto Function SHGetFileInfo Lib "shell32.dll" (ByVal pszPath As String, _
@@ -149,7 +149,7 @@ Public Class frmDropZone
 
             files = dirInfo.GetFiles("*.*")
             For Each fileInfo In files
-                If lvwEncDec_Insert(fileInfo.FullName) = False Then Exit Sub
+                If lvwEncDec_Insert(fileInfo.FullName) = False Then Continue For
             Next
 
             ' Replace anchor directory with path to
@@ -537,7 +537,7 @@ Public Class frmDropZone
 
             lv_progress_row += 1
 
-            lvwEncDec.Items.Item(index).Remove()
+            Me.Invoke(New MethodInvoker(AddressOf lvwEncDec.Items.Item(index).Remove))
 
         Loop
 
@@ -579,7 +579,7 @@ Public Class frmDropZone
         End If
     End Function
 
-    Private Function FormatBytes(ByVal num_bytes As Int32) As String
+    Private Function FormatBytes(ByVal num_bytes As Int64) As String
         Dim num_strBytes As String = Space(256)
         Dim strResult As String
 
@@ -788,19 +788,19 @@ Public Class frmDropZone
 
             If cboFile.SelectedIndex = 0 Then
                 lvi(0) = FileItem
-                lvwEncDec.Items.AddRange(lvi)
+                Me.Invoke(New MethodInvoker(Sub() lvwEncDec.Items.AddRange(lvi)))
                 If cbo Then ListViewFile.Add(myFileInfo.FullName)
 
             ElseIf cboFile.SelectedIndex = 1 Then
                 If LCase(myFileInfo.Extension) <> ".enx" Then
                     lvi(0) = FileItem
-                    lvwEncDec.Items.AddRange(lvi)
+                    Me.Invoke(New MethodInvoker(Sub() lvwEncDec.Items.AddRange(lvi)))
                     If cbo Then ListViewFile.Add(myFileInfo.FullName)
                 End If
             ElseIf cboFile.SelectedIndex = 2 Then
                 If LCase(myFileInfo.Extension) = ".enx" Then
                     lvi(0) = FileItem
-                    lvwEncDec.Items.AddRange(lvi)
+                    Me.Invoke(New MethodInvoker(Sub() lvwEncDec.Items.AddRange(lvi)))
                     If cbo Then ListViewFile.Add(myFileInfo.FullName)
                 End If
             End If
@@ -810,7 +810,7 @@ Public Class frmDropZone
         Catch ex As Exception
             Me.Cursor = Cursors.Default
             If ex.GetType.FullName = "System.Threading.ThreadAbortException" Then
-                lvwEncDec.Items.RemoveAt(lvwEncDec.Items.Count - 1)
+                lvwEncDec.Items.Remove(FileItem)
             Else
                 MsgBox(ex.Message, MsgBoxStyle.Critical, "Error Code " & Err.Number)
             End If
@@ -874,7 +874,7 @@ Public Class frmDropZone
                             Exit For
                         End If
                     Else
-                        If Not (lvwEncDec_Insert(strDirs(myLoop))) Then Exit For
+                        If Not (lvwEncDec_Insert(strDirs(myLoop))) Then Continue For
                     End If
                 Next
                 lvwColumnSorter.SortColumn = 0
@@ -1262,6 +1262,7 @@ Public Class frmDropZone
         lPath = LoadResString(1000)
 
         If Trim(lPath) = "" Then
+            Me.Cursor = Cursors.Default
             MsgBox(LoadLicString(515), MsgBoxStyle.Information, LoadLicString(301))
             Exit Sub
         End If
@@ -1356,6 +1357,7 @@ Public Class frmDropZone
         lPath = LoadResString(1002)
 
         If Trim(lPath) = "" Then
+            Me.Cursor = Cursors.Default
             MsgBox(LoadLicString(515), MsgBoxStyle.Information, LoadLicString(301))
             Exit Sub
         End If
@@ -1391,6 +1393,7 @@ Public Class frmDropZone
         lPath = LoadResString(1003)
 
         If Trim(lPath) = "" Then
+            Me.Cursor = Cursors.Default
             MsgBox(LoadLicString(515), MsgBoxStyle.Information, LoadLicString(301))
             Exit Sub
         End If
@@ -1511,7 +1514,7 @@ L0:
 
         Try
 
-            lvwEncDec.Items.Clear()
+            Me.Invoke(New MethodInvoker(AddressOf lvwEncDec.Items.Clear))
 
             Dim mypath As String
             For Each mypath In ListViewFile

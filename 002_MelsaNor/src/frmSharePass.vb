@@ -267,6 +267,7 @@ Public Class frmSharePass
                         Else
                             MsgBox(Replace(LoadAString(574), "%desc", Trim(txtdesc.Text), 1, -1, CompareMethod.Text), vbCritical, LoadAString(301))
                         End If
+                        Xml.XmlMenuItem()
                     End If
                 End If
             End If

@@ -139,12 +139,13 @@ Public Class frmSummary
     Private Sub FileExecute(ByVal i_filename As String)
         Me.Cursor = System.Windows.Forms.Cursors.WaitCursor
         Try
-            Dim proc As New Process()
-            With proc
-                .StartInfo.FileName = i_filename
-                .StartInfo.WindowStyle = ProcessWindowStyle.Normal
-                .Start()
-            End With
+            Using proc As New Process()
+                With proc
+                    .StartInfo.FileName = i_filename
+                    .StartInfo.WindowStyle = ProcessWindowStyle.Normal
+                    .Start()
+                End With
+            End Using
         Catch excp As Exception
 
             Me.Cursor = System.Windows.Forms.Cursors.Default

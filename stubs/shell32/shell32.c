@@ -1,5 +1,5 @@
 /* Stand-in for the two Windows shell calls that frmDropZone declares: SHGetFileInfo (shell32.dll)
-   and StrFormatByteSizeA (shlwapi.dll). Built as libshell32.so and libshlwapi.so, which Mono loads
+   and StrFormatByteSize64A (shlwapi.dll). Built as libshell32.so and libshlwapi.so, which Mono loads
    in their place from LD_LIBRARY_PATH. The small icon is a blank one made with libgdiplus. */
 #include <stdio.h>
 #include <string.h>
@@ -51,18 +51,18 @@ void *SHGetFileInfo(const char *path, int attributes, SHFILEINFO *info, unsigned
     return (void *)1;
 }
 
-/* The size as the shell writes it: bytes below 1 KB, else KB, MB or GB with three significant digits. */
-char *StrFormatByteSizeA(int size, char *buffer, unsigned int length)
+/* The size as the shell writes it: bytes below 1 KB, else KB, MB, GB or TB with three significant digits. */
+char *StrFormatByteSize64A(long long size, char *buffer, unsigned int length)
 {
-    static const char *units[] = { "KB", "MB", "GB" };
-    double value = (unsigned int)size;
+    static const char *units[] = { "KB", "MB", "GB", "TB" };
+    double value = (double)size;
     int unit = -1;
 
     if (value < 1024) {
-        snprintf(buffer, length, "%u bytes", (unsigned int)size);
+        snprintf(buffer, length, "%lld bytes", size);
         return buffer;
     }
-    while (value >= 1024 && unit < 2) {
+    while (value >= 1024 && unit < 3) {
         value /= 1024;
         unit++;
     }

@@ -16,6 +16,23 @@ Public Class EncryptTests
         Assert.Equal("ok Decrypt a.txt", Start())
         Assert.Equal("secret text", File.ReadAllText(plain))
         Assert.False(File.Exists(plain & ".enx"))
+
+        Dim twin As String = MakeFile("b.txt", "secret text")
+        Add(plain)
+        Add(twin)
+        Start()
+        Assert.NotEqual(File.ReadAllBytes(plain & ".enx"), File.ReadAllBytes(twin & ".enx"))
+
+        ' A file made before the random block, with the mark first, still decrypts.
+        Dim enc As New clsEncDec
+        File.Delete(twin & ".enx")
+        Using cs As New Security.Cryptography.CryptoStream(File.Create(twin & ".enx"), New Security.Cryptography.RijndaelManaged().CreateEncryptor(enc.CreateKey(mypass), enc.CreateIV("~!$)9%^2#al+03KS")), Security.Cryptography.CryptoStreamMode.Write)
+            Dim old() As Byte = Text.Encoding.ASCII.GetBytes("MelsaNor.enx.v01old text")
+            cs.Write(old, 0, old.Length)
+        End Using
+        Add(twin & ".enx")
+        Assert.Equal("ok Decrypt b.txt", Start())
+        Assert.Equal("old text", File.ReadAllText(twin))
     End Sub
 
     <Fact>

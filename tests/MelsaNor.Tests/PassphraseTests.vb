@@ -79,20 +79,20 @@ Public Class ShareStoreTests
         Dim mgr As New frmSharePass
         mgr.Show()
         Run(Sub() mgr.cmdAdd.PerformClick())
-        mgr.txtdesc.Text = "team"
+        mgr.txtdesc.Text = "R&D team"
         mgr.txtpass.Text = "short"
         Run(Sub() mgr.cmdAdd.PerformClick())
         Run(Sub() mgr.cmdUpdate.PerformClick())
-        mgr.txtdesc.Text = "team"
+        mgr.txtdesc.Text = "R&D team"
         mgr.txtpass.Text = "teampass1"
         Run(Sub() mgr.cmdAdd.PerformClick())
-        mgr.txtdesc.Text = "team"
+        mgr.txtdesc.Text = "R&D team"
         mgr.txtpass.Text = "otherpass1"
         Run(Sub() mgr.cmdAdd.PerformClick())
         Assert.Equal({"tester, please enter a description.", LoadAString(581), "tester, please select a share passphrase from the list first.", _
-                      "tester, the share passphrase team has been added.", "tester, a share passphrase with this description already exists."}, Messages)
-        Assert.Equal("team teampass1", mgr.ListView1.Items(0).Text & " " & mgr.ListView1.Items(0).SubItems(1).Text)
-        Assert.Equal("team", frm_DropZone.mnuSharePass.MenuItems(0).Text)
+                      "tester, the share passphrase R&D team has been added.", "tester, a share passphrase with this description already exists."}, Messages)
+        Assert.Equal("R&D team teampass1", mgr.ListView1.Items(0).Text & " " & mgr.ListView1.Items(0).SubItems(1).Text)
+        Assert.Equal("R&D team", frm_DropZone.mnuSharePass.MenuItems(0).Text)
         Assert.DoesNotContain("teampass1", File.ReadAllText(Path.Combine(Dir, "764hdy9!#6.xml")))
 
         Messages.Clear()
@@ -126,7 +126,7 @@ Public Class ShareStoreTests
     Public Sub Job19_ChangePassphraseReEncryptsTheStore()
         Dim store As New clsXML
         store.XmlCreate()
-        store.XmlAdd(New clsXML.XmlInfo With {.JobID = 1, .JobName = "team", .JobPass = "teampass1"})
+        store.XmlAdd(New clsXML.XmlInfo With {.JobID = 1, .JobName = "R&D team", .JobPass = "teampass1"})
         Dim change As New frmChangePass
         change.Show()
         change.txtcurrent.Text = "wrongpass1"
@@ -143,8 +143,8 @@ Public Class ShareStoreTests
         Assert.Equal({SECERT_KEY & "newpass123", "newpass123"}, {mypass, myPassForShare})
         Dim stored As New ListView
         store.XmlRetrieve(stored)
-        Assert.Equal("team teampass1", stored.Items(0).Text & " " & stored.Items(0).SubItems(1).Text)
-        Assert.Equal("team", frm_DropZone.mnuSharePass.MenuItems(0).Text)
+        Assert.Equal("R&D team teampass1", stored.Items(0).Text & " " & stored.Items(0).SubItems(1).Text)
+        Assert.Equal("R&D team", frm_DropZone.mnuSharePass.MenuItems(0).Text)
     End Sub
 
     <Fact>
@@ -166,14 +166,14 @@ Public Class MigrationTests
     <Fact>
     Public Sub Job20_AnOldShareFileMovesIntoTheStoreAndIsWiped()
         Dim old As String = Path.Combine(Dir, "sharepass.xml")
-        File.WriteAllText(old, "<my.Encoder><Job ID=""7""><JobName>old</JobName><Pass>" & New clsEncDecString().EncryptString128Bit("oldpass12", SECERT_KEY) & "</Pass><Default>1</Default></Job></my.Encoder>")
+        File.WriteAllText(old, "<my.Encoder><Job ID=""7""><JobName>R&amp;D old</JobName><Pass>" & New clsEncDecString().EncryptString128Bit("oldpass12", SECERT_KEY) & "</Pass><Default>1</Default></Job></my.Encoder>")
         LogIn("loginpass1")
         Assert.False(File.Exists(old))
         Assert.False(File.Exists(old & "qwe"))
         Dim stored As New ListView
         Dim store As New clsXML
         store.XmlRetrieve(stored)
-        Assert.Equal("old oldpass12 7 1", String.Join(" ", stored.Items(0).SubItems.Cast(Of ListViewItem.ListViewSubItem).Select(Function(s) s.Text)))
+        Assert.Equal("R&D old oldpass12 7 1", String.Join(" ", stored.Items(0).SubItems.Cast(Of ListViewItem.ListViewSubItem).Select(Function(s) s.Text)))
         Assert.True(frm_DropZone.mnuSharePass.MenuItems(0).Checked)
     End Sub
 End Class
