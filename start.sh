@@ -3,9 +3,9 @@
 set -euo pipefail
 cd "$(dirname "$0")"
 stubs/shell32/build.sh
-dotnet build 002_MelsaNor/src -nologo -v q -clp:ErrorsOnly
+dotnet build MelsaNor -nologo -v q -clp:ErrorsOnly
 python3 stubs/server/server.py 8731 1.0.0 &
 trap "kill $!" EXIT
 root=$PWD
-cd 002_MelsaNor/src/bin/Debug/net48
+cd MelsaNor/bin/Debug/net48
 MONO_IOMAP=all LD_LIBRARY_PATH="$root/stubs/shell32" mono MelsaNor.exe
