@@ -6,7 +6,7 @@ Module ModGeneral
     ''' <summary>
     ''' The program's fixed key text, put before every passphrase that is digested or used as a key.
     ''' </summary>
-    Public Const SECERT_KEY As String = "MelsaNor#my.encoder@2"
+    Public Const SECRET_KEY As String = "MelsaNor#my.encoder@2"
     Public Const DEFAULT_FONT As String = "Tahoma"
     Public Const DEFAULT_FONTSIZE_8 As Single = 8.25!
     Public Const DEFAULT_FONTSIZE_9 As Single = 9.0!
@@ -23,11 +23,11 @@ Module ModGeneral
     Public boolTrial As Boolean
     Public boolIn As Boolean
     ''' <summary>
-    ''' SECERT_KEY and the login passphrase, the key of every file operation.
+    ''' SECRET_KEY and the login passphrase, the key of every file operation.
     ''' </summary>
     Public mypass As String
     ''' <summary>
-    ''' The login passphrase alone; the share store is encrypted with it and SECERT_KEY.
+    ''' The login passphrase alone; the share store is encrypted with it and SECRET_KEY.
     ''' </summary>
     Public myPassForShare As String
     ''' <summary>

@@ -11,7 +11,7 @@ Public Class clsLicense
     Public Sub New()
         If FileExists(LicenseFile) Then
             Dim lines() As String = File.ReadAllLines(LicenseFile)
-            If lines.Length = 3 AndAlso lines(1) = Device() AndAlso lines(2) = DigestStrToHexStr(SECERT_KEY & lines(0) & lines(1)) Then Key = lines(0)
+            If lines.Length = 3 AndAlso lines(1) = Device() AndAlso lines(2) = DigestStrToHexStr(SECRET_KEY & lines(0) & lines(1)) Then Key = lines(0)
         End If
     End Sub
 
@@ -33,7 +33,7 @@ Public Class clsLicense
     ''' Keeps a key that the licence server has accepted for this device.
     ''' </summary>
     Public Sub Keep(ByVal strKey As String)
-        File.WriteAllLines(LicenseFile, New String() {strKey, Device(), DigestStrToHexStr(SECERT_KEY & strKey & Device())})
+        File.WriteAllLines(LicenseFile, New String() {strKey, Device(), DigestStrToHexStr(SECRET_KEY & strKey & Device())})
         Key = strKey
     End Sub
 End Class

@@ -10,7 +10,7 @@ Public Class clsXML
     Private FileName2 As String = Application.StartupPath & "\sharepass.xml"
     ''' <summary>
     ''' Main store: a root "my.Encoder" element holding Job elements, each with an ID attribute and
-    ''' JobName, Pass and Default children. Pass is encrypted with myPassForShare &amp; SECERT_KEY.
+    ''' JobName, Pass and Default children. Pass is encrypted with myPassForShare &amp; SECRET_KEY.
     ''' </summary>
     Private FileName As String = Application.StartupPath & "\764hdy9!#6.xml"
     ''' <summary>
@@ -75,7 +75,7 @@ Public Class clsXML
                 If Not Doc_Reader Is Nothing Then
                     If CDbl(Doc_Reader.Attributes("ID").Value) = data.JobID Then
                         Doc_Reader.SelectSingleNode("JobName").InnerText = data.JobName
-                        Doc_Reader.SelectSingleNode("Pass").InnerText = EncDec.EncryptString128Bit(data.JobPass, myPassForShare & SECERT_KEY)
+                        Doc_Reader.SelectSingleNode("Pass").InnerText = EncDec.EncryptString128Bit(data.JobPass, myPassForShare & SECRET_KEY)
                         Doc_Reader.SelectSingleNode("Default").InnerText = CStr(data.JobDefault)
                     End If
                 End If
@@ -137,7 +137,7 @@ Public Class clsXML
                 Dim Doc_List As Xml.XmlNodeList = Doc.SelectNodes("//Job")
                 For Each Doc_Reader In Doc_List
                     If Not Doc_Reader Is Nothing Then
-                        If EncDec.DecryptString128Bit(Trim(Doc_Reader.SelectSingleNode("Pass").InnerXml), myPassForShare & SECERT_KEY) <> "" Then
+                        If EncDec.DecryptString128Bit(Trim(Doc_Reader.SelectSingleNode("Pass").InnerXml), myPassForShare & SECRET_KEY) <> "" Then
                             menuitem(Index) = New MenuItem
                             menuitem(Index).Text = Trim(Doc_Reader.SelectSingleNode("JobName").InnerText)
                             frm_DropZone.mnuSharePass.MenuItems.Add(menuitem(Index))
@@ -245,9 +245,9 @@ Public Class clsXML
             LV.Items.Clear()
             For Each Doc_Reader In Doc_List
                 If Not Doc_Reader Is Nothing Then
-                    If EncDec.DecryptString128Bit(Trim(Doc_Reader.SelectSingleNode("Pass").InnerXml), myPassForShare & SECERT_KEY) <> "" Then
+                    If EncDec.DecryptString128Bit(Trim(Doc_Reader.SelectSingleNode("Pass").InnerXml), myPassForShare & SECRET_KEY) <> "" Then
                         Dim ListViewItem_Share As New ListViewItem(Doc_Reader.SelectSingleNode("JobName").InnerText)
-                        ListViewItem_Share.SubItems.Add(EncDec.DecryptString128Bit(Trim(Doc_Reader.SelectSingleNode("Pass").InnerXml), myPassForShare & SECERT_KEY))
+                        ListViewItem_Share.SubItems.Add(EncDec.DecryptString128Bit(Trim(Doc_Reader.SelectSingleNode("Pass").InnerXml), myPassForShare & SECRET_KEY))
                         ListViewItem_Share.SubItems.Add(Doc_Reader.Attributes("ID").Value)
                         If Doc_Reader.SelectSingleNode("Default").InnerXml = "1" Then
                             ListViewItem_Share.SubItems.Add(CStr(1))
@@ -281,7 +281,7 @@ Public Class clsXML
             ' Added as a text node, so markup characters in the name are escaped and not parsed.
             Doc_Parent.FirstChild.AppendChild(Doc.CreateTextNode(data.JobName))
             Doc_Parent.AppendChild(Doc.CreateWhitespace(vbCrLf))
-            Doc_Parent.Item("Pass").InnerText = EncDec.EncryptString128Bit(data.JobPass, myPassForShare & SECERT_KEY)
+            Doc_Parent.Item("Pass").InnerText = EncDec.EncryptString128Bit(data.JobPass, myPassForShare & SECRET_KEY)
             Doc_Parent.Item("Default").InnerText = CStr(data.JobDefault)
             With Doc.DocumentElement
                 .AppendChild(Doc_Parent)
@@ -426,7 +426,7 @@ Public Class clsXML
 
     ''' <summary>
     ''' Moves entries from the share-password file into the main store. Old passwords were encrypted
-    ''' with SECERT_KEY alone and are re-encrypted with myPassForShare &amp; SECERT_KEY.
+    ''' with SECRET_KEY alone and are re-encrypted with myPassForShare &amp; SECRET_KEY.
     ''' </summary>
     Public Function TestRetrieveSharePass()
         Try
@@ -452,7 +452,7 @@ Public Class clsXML
                         ReDim Preserve ddd(Total)
                         aaa(Total) = Doc_Reader.Attributes("ID").Value
                         bbb(Total) = Doc_Reader.SelectSingleNode("JobName").InnerText
-                        ccc(Total) = EncDec.DecryptString128Bit(Trim(Doc_Reader.SelectSingleNode("Pass").InnerXml), SECERT_KEY)
+                        ccc(Total) = EncDec.DecryptString128Bit(Trim(Doc_Reader.SelectSingleNode("Pass").InnerXml), SECRET_KEY)
                         ddd(Total) = Doc_Reader.SelectSingleNode("Default").InnerXml
                     End If
                 Next
@@ -491,7 +491,7 @@ Public Class clsXML
                                               "<Default></Default>"
                         Doc_Parent.FirstChild.AppendChild(Docs.CreateTextNode(XmlInfo.JobName))
                         Doc_Parent.AppendChild(Docs.CreateWhitespace(vbCrLf))
-                        Doc_Parent.Item("Pass").InnerText = EncDec.EncryptString128Bit(XmlInfo.JobPass, myPassForShare & SECERT_KEY)
+                        Doc_Parent.Item("Pass").InnerText = EncDec.EncryptString128Bit(XmlInfo.JobPass, myPassForShare & SECRET_KEY)
                         Doc_Parent.Item("Default").InnerText = CStr(XmlInfo.JobDefault)
                         With Docs.DocumentElement
                             .AppendChild(Doc_Parent)
@@ -544,7 +544,7 @@ Public Class clsXML
                         bbb(Total) = Doc_Reader.SelectSingleNode("JobName").InnerText
                         ' Old values are decrypted with the current password and re-encrypted
                         ' further down with strNewPass.
-                        ccc(Total) = EncDec.DecryptString128Bit(Trim(Doc_Reader.SelectSingleNode("Pass").InnerXml), strCurrentPass & SECERT_KEY)
+                        ccc(Total) = EncDec.DecryptString128Bit(Trim(Doc_Reader.SelectSingleNode("Pass").InnerXml), strCurrentPass & SECRET_KEY)
                         ddd(Total) = Doc_Reader.SelectSingleNode("Default").InnerXml
                     End If
                 Next
@@ -581,7 +581,7 @@ Public Class clsXML
                                               "<Default></Default>"
                         Doc_Parent.FirstChild.AppendChild(Docs.CreateTextNode(XmlInfo.JobName))
                         Doc_Parent.AppendChild(Docs.CreateWhitespace(vbCrLf))
-                        Doc_Parent.Item("Pass").InnerText = EncDec.EncryptString128Bit(XmlInfo.JobPass, strNewPass & SECERT_KEY)
+                        Doc_Parent.Item("Pass").InnerText = EncDec.EncryptString128Bit(XmlInfo.JobPass, strNewPass & SECRET_KEY)
                         Doc_Parent.Item("Default").InnerText = CStr(XmlInfo.JobDefault)
                         With Docs.DocumentElement
                             .AppendChild(Doc_Parent)

@@ -23,7 +23,7 @@ Public Class frmChangePass
     ''' </summary>
     Private Sub cmdOK_Click(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles cmdOK.Click
         Dim bpFile As String = System.AppDomain.CurrentDomain.BaseDirectory & "bp.dat"
-        If DigestStrToHexStr(SECERT_KEY & Trim(txtcurrent.Text)) <> System.IO.File.ReadAllText(bpFile).Trim() Then
+        If DigestStrToHexStr(SECRET_KEY & Trim(txtcurrent.Text)) <> System.IO.File.ReadAllText(bpFile).Trim() Then
             MsgBox(LoadAString(514), MsgBoxStyle.Information, LoadAString(&H134))
             txtcurrent.Text = ""
             txtcurrent.Focus()
@@ -40,7 +40,7 @@ Public Class frmChangePass
             Exit Sub
         End If
 
-        mypass = SECERT_KEY & Trim(txtpass0.Text)
+        mypass = SECRET_KEY & Trim(txtpass0.Text)
         System.IO.File.WriteAllText(bpFile, DigestStrToHexStr(mypass) & vbCrLf)
         Dim myXML As New clsXML
         myXML.ChangeMainPass(Trim(txtcurrent.Text), Trim(txtpass0.Text))

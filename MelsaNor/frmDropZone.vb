@@ -308,7 +308,7 @@ Public Class frmDropZone
                         End If
                     Next
 
-                    sharepass = myDecString.DecryptString128Bit(myXML.XmlRetrievePass(sharePassKey.Text), myPassForShare & SECERT_KEY)
+                    sharepass = myDecString.DecryptString128Bit(myXML.XmlRetrievePass(sharePassKey.Text), myPassForShare & SECRET_KEY)
                     If sharepass = "" Then Exit Sub
                 End If
 

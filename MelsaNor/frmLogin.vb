@@ -94,7 +94,7 @@ Public Class frmLogin
                     Exit Sub
 
                 End If
-                mypass = SECERT_KEY & Trim(txtpass0.Text)
+                mypass = SECRET_KEY & Trim(txtpass0.Text)
 
                 hstr = DigestStrToHexStr(mypass)
 
@@ -124,7 +124,7 @@ Public Class frmLogin
                     txtpass1.Focus()
                     Exit Sub
                 End If
-                mypass = SECERT_KEY & Trim(txtpass0.Text)
+                mypass = SECRET_KEY & Trim(txtpass0.Text)
 
                 hstr = DigestStrToHexStr(mypass)
 
@@ -181,13 +181,13 @@ Public Class frmLogin
                 mycontents = filereader.ReadToEnd().Trim()
                 filereader.Close()
 
-                sContent = SECERT_KEY & Trim(txtpass.Text)
+                sContent = SECRET_KEY & Trim(txtpass.Text)
 
 
                 hstr = DigestStrToHexStr(sContent)
 
                 If hstr = mycontents Then
-                    mypass = SECERT_KEY & Trim(txtpass.Text)
+                    mypass = SECRET_KEY & Trim(txtpass.Text)
                     myPassForShare = Trim(txtpass.Text)
                     System.Threading.Thread.Sleep(1000)
                     Me.Hide()

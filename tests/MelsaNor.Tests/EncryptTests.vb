@@ -42,7 +42,7 @@ Public Class EncryptTests
         Start()
         Dim sealed() As Byte = File.ReadAllBytes(plain & ".enx")
         For Each other As String In {"otherpass1", "otherpass2", "otherpass3", "otherpass4"}
-            mypass = SECERT_KEY & other
+            mypass = SECRET_KEY & other
             Add(plain & ".enx")
             Assert.Equal("failed Decrypt a.txt.enx", Start())
             Assert.False(File.Exists(plain))

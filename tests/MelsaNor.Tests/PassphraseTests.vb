@@ -18,13 +18,13 @@ Public Class PassphraseTests
             Run(Sub() login.cmdApply.PerformClick())
         Next
         Assert.Equal({LoadAString(513), LoadAString(506), LoadAString(506), LoadAString(508), "tester, your passphrase has been saved."}, Messages)
-        Assert.Equal(DigestStrToHexStr(SECERT_KEY & "longenough"), StoredDigest)
+        Assert.Equal(DigestStrToHexStr(SECRET_KEY & "longenough"), StoredDigest)
         Assert.True(login.Panel1.Visible)
     End Sub
 
     <Fact>
     Public Sub Job3_LoginOpensTheMainWindowOnlyForTheRightPassphrase()
-        File.WriteAllText(Path.Combine(Dir, "bp.dat"), DigestStrToHexStr(SECERT_KEY & "rightpass1") & vbCrLf)
+        File.WriteAllText(Path.Combine(Dir, "bp.dat"), DigestStrToHexStr(SECRET_KEY & "rightpass1") & vbCrLf)
         Dim login As New frmLogin
         login.Show()
         login.txtpass.Text = "wrongpass1"
@@ -35,28 +35,28 @@ Public Class PassphraseTests
         Run(Sub() login.cmdOK.PerformClick())
         Assert.True(frm_DropZone.Visible)
         Assert.False(login.Visible)
-        Assert.Equal({SECERT_KEY & "rightpass1", "rightpass1"}, {mypass, myPassForShare})
+        Assert.Equal({SECRET_KEY & "rightpass1", "rightpass1"}, {mypass, myPassForShare})
     End Sub
 
     <Fact>
     Public Sub Job4_ManagePassphraseResetsItOnlyAfterTheConfirmation()
-        File.WriteAllText(Path.Combine(Dir, "bp.dat"), DigestStrToHexStr(SECERT_KEY & "rightpass1"))
+        File.WriteAllText(Path.Combine(Dir, "bp.dat"), DigestStrToHexStr(SECRET_KEY & "rightpass1"))
         Dim login As New frmLogin
         login.Show()
         login.Command1.PerformClick()
         login.txtpass0.Text = "newpass123"
         login.txtpass1.Text = "newpass123"
         Run(Sub() login.cmdApply.PerformClick(), DialogResult.Cancel)
-        Assert.Equal(DigestStrToHexStr(SECERT_KEY & "rightpass1"), StoredDigest)
+        Assert.Equal(DigestStrToHexStr(SECRET_KEY & "rightpass1"), StoredDigest)
         Run(Sub() login.cmdApply.PerformClick())
-        Assert.Equal(DigestStrToHexStr(SECERT_KEY & "newpass123"), StoredDigest)
+        Assert.Equal(DigestStrToHexStr(SECRET_KEY & "newpass123"), StoredDigest)
         Assert.StartsWith("tester, files encrypted", Messages(0))
         Assert.True(login.Panel1.Visible)
     End Sub
 
     <Fact>
     Public Sub Job5_CancelEscapeAndFileExitEndTheProgram()
-        File.WriteAllText(Path.Combine(Dir, "bp.dat"), DigestStrToHexStr(SECERT_KEY & "rightpass1"))
+        File.WriteAllText(Path.Combine(Dir, "bp.dat"), DigestStrToHexStr(SECRET_KEY & "rightpass1"))
         Run(AddressOf ModGeneral.Main, , Sub(f) If TypeOf f Is frmLogin Then CType(f, frmLogin).cmdCancel.PerformClick())
         Run(AddressOf ModGeneral.Main, , Sub(f) If TypeOf f Is frmLogin Then CallPrivate(f, "txtpass_KeyDown", f, New KeyEventArgs(Keys.Escape)))
         Run(AddressOf ModGeneral.Main, , Sub(f)
@@ -139,8 +139,8 @@ Public Class ShareStoreTests
         change.txtpass1.Text = "newpass123"
         Run(Sub() change.cmdOK.PerformClick())
         Assert.Equal({LoadAString(514), LoadAString(508), "tester, your passphrase has been saved."}, Messages)
-        Assert.Equal(DigestStrToHexStr(SECERT_KEY & "newpass123"), File.ReadAllText(Path.Combine(Dir, "bp.dat")).Trim())
-        Assert.Equal({SECERT_KEY & "newpass123", "newpass123"}, {mypass, myPassForShare})
+        Assert.Equal(DigestStrToHexStr(SECRET_KEY & "newpass123"), File.ReadAllText(Path.Combine(Dir, "bp.dat")).Trim())
+        Assert.Equal({SECRET_KEY & "newpass123", "newpass123"}, {mypass, myPassForShare})
         Dim stored As New ListView
         store.XmlRetrieve(stored)
         Assert.Equal("R&D team teampass1", stored.Items(0).Text & " " & stored.Items(0).SubItems(1).Text)
@@ -166,7 +166,7 @@ Public Class MigrationTests
     <Fact>
     Public Sub Job20_AnOldShareFileMovesIntoTheStoreAndIsWiped()
         Dim old As String = Path.Combine(Dir, "sharepass.xml")
-        File.WriteAllText(old, "<my.Encoder><Job ID=""7""><JobName>R&amp;D old</JobName><Pass>" & New clsEncDecString().EncryptString128Bit("oldpass12", SECERT_KEY) & "</Pass><Default>1</Default></Job></my.Encoder>")
+        File.WriteAllText(old, "<my.Encoder><Job ID=""7""><JobName>R&amp;D old</JobName><Pass>" & New clsEncDecString().EncryptString128Bit("oldpass12", SECRET_KEY) & "</Pass><Default>1</Default></Job></my.Encoder>")
         LogIn("loginpass1")
         Assert.False(File.Exists(old))
         Assert.False(File.Exists(old & "qwe"))

@@ -101,7 +101,7 @@ Public MustInherit Class ProgramTest
     ''' Makes the login passphrase and logs in with it, through the login window.
     ''' </summary>
     Protected Sub LogIn(ByVal pass As String)
-        File.WriteAllText(Path.Combine(Dir, "bp.dat"), DigestStrToHexStr(SECERT_KEY & pass))
+        File.WriteAllText(Path.Combine(Dir, "bp.dat"), DigestStrToHexStr(SECRET_KEY & pass))
         Dim login As New frmLogin
         login.Show()
         login.txtpass.Text = pass
