@@ -85,7 +85,7 @@ Public Class frmDropZone
         InitializeComponent()
     End Sub
 
-    Private Sub Form1_SizeChanged(ByVal sender As Object, ByVal e As System.EventArgs) Handles MyBase.SizeChanged
+    Private Sub frmDropZone_SizeChanged(ByVal sender As Object, ByVal e As System.EventArgs) Handles MyBase.SizeChanged
         If (lvwEncDec.Columns.Count > 0) Then
             lvwEncDec.Columns.Item(0).Width = CInt(lvwEncDec.Width / 2 - 25)
             lvwEncDec.Columns.Item(1).Width = CInt((lvwEncDec.Width / 10 * 1.5))
@@ -992,7 +992,7 @@ Public Class frmDropZone
         End If
     End Sub
 
-    Private Sub ListView2_ColumnClick(ByVal sender As Object, ByVal e As System.Windows.Forms.ColumnClickEventArgs) Handles lvwEncDec.ColumnClick
+    Private Sub lvwEncDec_ColumnClick(ByVal sender As Object, ByVal e As System.Windows.Forms.ColumnClickEventArgs) Handles lvwEncDec.ColumnClick
         If Not m_ThreadList.Item(0) Is Nothing Then Exit Sub
         If Not m_ThreadList.Item(1) Is Nothing Then Exit Sub
 
@@ -1421,7 +1421,7 @@ L0:
     End Sub
 
 
-    Private Sub mnuHelpAbout_Click_1(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles mnuHelpAbout.Click
+    Private Sub mnuHelpAbout_Click(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles mnuHelpAbout.Click
         Dim aboutForm As frmAbout = New frmAbout
         aboutForm.ShowDialog()
     End Sub
@@ -1433,7 +1433,7 @@ L0:
         skinForm.ShowDialog()
     End Sub
 
-    Private Sub mnuSharePass_Click(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles mnuBackSharePass.Click
+    Private Sub mnuBackSharePass_Click(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles mnuBackSharePass.Click
 
     End Sub
 

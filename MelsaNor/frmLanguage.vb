@@ -66,7 +66,7 @@ Public Class frmLanguage
 L0:
     End Function
 
-    Private Sub cmdApply_Click(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles cmdOK.Click
+    Private Sub cmdOK_Click(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles cmdOK.Click
         Dim slcid As String
         If cblcid.SelectedIndex = -1 Then
             MsgBox(ModLoadResLicense.LoadLicString(585), MsgBoxStyle.Exclamation, ModLoadResLicense.LoadLicString(300))
@@ -142,7 +142,7 @@ L0:
         Dim KeyCode As Integer = eventArgs.KeyCode
         If KeyCode = System.Windows.Forms.Keys.Enter Then
             ' The click handlers do not use sender or e, so passing Nothing does not change them.
-            cmdApply_Click(Nothing, Nothing)
+            cmdOK_Click(Nothing, Nothing)
         ElseIf KeyCode = System.Windows.Forms.Keys.Escape Then
             cmdCancel_Click(Nothing, Nothing)
         End If
@@ -152,7 +152,7 @@ L0:
     Private Sub frmLanguage_KeyDown(ByVal eventSender As System.Object, ByVal eventArgs As System.Windows.Forms.KeyEventArgs) Handles MyBase.KeyDown
         Dim KeyCode As Integer = eventArgs.KeyCode
         If KeyCode = System.Windows.Forms.Keys.Enter Then
-            cmdApply_Click(Nothing, Nothing)
+            cmdOK_Click(Nothing, Nothing)
         ElseIf KeyCode = System.Windows.Forms.Keys.Escape Then
             cmdCancel_Click(Nothing, Nothing)
         End If

@@ -9,7 +9,7 @@ Public Class frmSharePass
     Private Xml As New clsXML
     Private XmlInfo As clsXML.XmlInfo
 
-    Private Sub frmChangePass_Load(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles MyBase.Load
+    Private Sub frmSharePass_Load(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles MyBase.Load
         LoadCaption()
         Xml.XmlRetrieve(ListView1)
         ' Clearing resets XmlInfo and the hidden ID and default boxes, so nothing counts as
