@@ -7,7 +7,7 @@ Public Class clsXML
     ''' Share-password file read once by TestRetrieveSharePass and then renamed and wiped, so the
     ''' migration runs only while this file exists.
     ''' </summary>
-    Private FileName2 As String = Application.StartupPath & "\sharepass.xml"
+    Private ShareFileName As String = Application.StartupPath & "\sharepass.xml"
     ''' <summary>
     ''' Main store: a root "my.Encoder" element holding Job elements, each with an ID attribute and
     ''' JobName, Pass and Default children. Pass is encrypted with myPassForShare &amp; SECRET_KEY.
@@ -16,7 +16,7 @@ Public Class clsXML
     ''' <summary>
     ''' Scratch file that ChangeMainPass builds before it replaces the main store.
     ''' </summary>
-    Private FileName3 As String = Application.StartupPath & "\764hdy9!#6.xmltemp"
+    Private TempFileName As String = Application.StartupPath & "\764hdy9!#6.xmltemp"
     ''' <summary>
     ''' Slot 0 is never used; menu entries start at index 1.
     ''' </summary>
@@ -31,21 +31,21 @@ Public Class clsXML
         End Set
     End Property
 
-    Public Property Name2() As String
+    Public Property ShareFile() As String
         Get
-            Return FileName2
+            Return ShareFileName
         End Get
         Set(ByVal value As String)
-            FileName2 = value
+            ShareFileName = value
         End Set
     End Property
 
-    Public Property Name3() As String
+    Public Property TempFile() As String
         Get
-            Return FileName3
+            Return TempFileName
         End Get
         Set(ByVal value As String)
-            FileName3 = value
+            TempFileName = value
         End Set
     End Property
 
@@ -130,7 +130,7 @@ Public Class clsXML
                 Dim Total As Integer = XmlTotalNode() + 1
                 ReDim menuitem(Total)
                 frm_DropZone.mnuSharePass.MenuItems.Clear()
-                Dim FirsTime As Boolean = True
+                Dim FirstTime As Boolean = True
                 Dim Doc As New Xml.XmlDocument
                 Dim Doc_Reader As Xml.XmlNode
                 Doc.Load(Name)
@@ -147,9 +147,9 @@ Public Class clsXML
                                 ' Only the first default found is saved back. XmlCheckDefault
                                 ' clears Default on every other job on disk, though this pass may
                                 ' still tick several entries.
-                                If FirsTime Then
+                                If FirstTime Then
                                     XmlCheckDefault(Trim(Doc_Reader.SelectSingleNode("JobName").InnerText))
-                                    FirsTime = False
+                                    FirstTime = False
                                 End If
                             End If
                             ' Index moves only for shown entries, so menu indexes need not line up
@@ -165,10 +165,10 @@ Public Class clsXML
     End Sub
 
     ''' <summary>
-    ''' Sets Default to 1 on every job whose trimmed name equals JobNama and to 0 on all others.
+    ''' Sets Default to 1 on every job whose trimmed name equals JobName and to 0 on all others.
     ''' With no argument, every default is cleared unless a job has a blank name.
     ''' </summary>
-    Public Sub XmlCheckDefault(Optional ByVal JobNama As String = "")
+    Public Sub XmlCheckDefault(Optional ByVal JobName As String = "")
         Try
             Dim Doc As New Xml.XmlDocument
             Dim Doc_Reader As Xml.XmlNode
@@ -176,7 +176,7 @@ Public Class clsXML
             Dim Doc_List As Xml.XmlNodeList = Doc.SelectNodes("//Job")
             For Each Doc_Reader In Doc_List
                 If Not Doc_Reader Is Nothing Then
-                    If Trim(Doc_Reader.SelectSingleNode("JobName").InnerText) = JobNama Then
+                    If Trim(Doc_Reader.SelectSingleNode("JobName").InnerText) = JobName Then
                         Doc_Reader.SelectSingleNode("Default").InnerText = "1"
                     Else
                         Doc_Reader.SelectSingleNode("Default").InnerText = "0"
@@ -430,30 +430,30 @@ Public Class clsXML
     ''' </summary>
     Public Function TestRetrieveSharePass()
         Try
-            If FileExists(Name2) Then
+            If FileExists(ShareFile) Then
                 Dim XmlInfo As XmlInfo
                 Dim Doc As New Xml.XmlDocument
                 Dim Doc_Reader As Xml.XmlNode
-                Doc.Load(Name2)
+                Doc.Load(ShareFile)
                 Dim Doc_List As Xml.XmlNodeList = Doc.SelectNodes("//Job")
                 Dim Total As Integer = 0
                 ' The arrays are 1-based. Slot 0 stays empty, so an upper bound of 0 means no
                 ' jobs.
-                Dim aaa(Total) As String
-                Dim bbb(Total) As String
-                Dim ccc(Total) As String
-                Dim ddd(Total) As String
+                Dim JobIDs(Total) As String
+                Dim JobNames(Total) As String
+                Dim JobPasses(Total) As String
+                Dim JobDefaults(Total) As String
                 For Each Doc_Reader In Doc_List
                     If Not Doc_Reader Is Nothing Then
                         Total += 1
-                        ReDim Preserve aaa(Total)
-                        ReDim Preserve bbb(Total)
-                        ReDim Preserve ccc(Total)
-                        ReDim Preserve ddd(Total)
-                        aaa(Total) = Doc_Reader.Attributes("ID").Value
-                        bbb(Total) = Doc_Reader.SelectSingleNode("JobName").InnerText
-                        ccc(Total) = EncDec.DecryptString128Bit(Trim(Doc_Reader.SelectSingleNode("Pass").InnerXml), SECRET_KEY)
-                        ddd(Total) = Doc_Reader.SelectSingleNode("Default").InnerXml
+                        ReDim Preserve JobIDs(Total)
+                        ReDim Preserve JobNames(Total)
+                        ReDim Preserve JobPasses(Total)
+                        ReDim Preserve JobDefaults(Total)
+                        JobIDs(Total) = Doc_Reader.Attributes("ID").Value
+                        JobNames(Total) = Doc_Reader.SelectSingleNode("JobName").InnerText
+                        JobPasses(Total) = EncDec.DecryptString128Bit(Trim(Doc_Reader.SelectSingleNode("Pass").InnerXml), SECRET_KEY)
+                        JobDefaults(Total) = Doc_Reader.SelectSingleNode("Default").InnerXml
                     End If
                 Next
                 'create a new main file
@@ -472,12 +472,12 @@ Public Class clsXML
                     .Close()
                 End With
                 'then add every job name and job pass into the new file
-                If aaa.GetUpperBound(0) > 0 Then
-                    For i = 1 To aaa.GetUpperBound(0)
-                        XmlInfo.JobID = CInt(aaa(i))
-                        XmlInfo.JobName = bbb(i)
-                        XmlInfo.JobPass = ccc(i)
-                        XmlInfo.JobDefault = CInt(ddd(i))
+                If JobIDs.GetUpperBound(0) > 0 Then
+                    For i = 1 To JobIDs.GetUpperBound(0)
+                        XmlInfo.JobID = CInt(JobIDs(i))
+                        XmlInfo.JobName = JobNames(i)
+                        XmlInfo.JobPass = JobPasses(i)
+                        XmlInfo.JobDefault = CInt(JobDefaults(i))
                         ' The file is reloaded and saved for each job, so a failure partway leaves
                         ' the earlier jobs saved.
                         Dim Docs As New System.Xml.XmlDocument
@@ -504,11 +504,11 @@ Public Class clsXML
                 End If
 
                 'then rename the old share file
-                FileSystem.Rename(FileName2, FileName2 & "qwe")
+                FileSystem.Rename(ShareFileName, ShareFileName & "qwe")
 
                 'test if complete, then wipe the old share file
-                If FileExists(FileName) And FileExists(FileName2 & "qwe") Then
-                    STWipe(FileName2 & "qwe")
+                If FileExists(FileName) And FileExists(ShareFileName & "qwe") Then
+                    STWipe(ShareFileName & "qwe")
                 End If
             End If
         Catch ex As Exception
@@ -516,7 +516,7 @@ Public Class clsXML
     End Function
 
     ''' <summary>
-    ''' Builds the re-encrypted store in Name3 so the main file is untouched until both renames run.
+    ''' Builds the re-encrypted store in TempFile so the main file is untouched until both renames run.
     ''' Any exception before the renames, such as a non-numeric Default, leaves the main file as it
     ''' was.
     ''' </summary>
@@ -529,27 +529,27 @@ Public Class clsXML
                 Doc.Load(Name)
                 Dim Doc_List As Xml.XmlNodeList = Doc.SelectNodes("//Job")
                 Dim Total As Integer = 0
-                Dim aaa(Total) As String
-                Dim bbb(Total) As String
-                Dim ccc(Total) As String
-                Dim ddd(Total) As String
+                Dim JobIDs(Total) As String
+                Dim JobNames(Total) As String
+                Dim JobPasses(Total) As String
+                Dim JobDefaults(Total) As String
                 For Each Doc_Reader In Doc_List
                     If Not Doc_Reader Is Nothing Then
                         Total += 1
-                        ReDim Preserve aaa(Total)
-                        ReDim Preserve bbb(Total)
-                        ReDim Preserve ccc(Total)
-                        ReDim Preserve ddd(Total)
-                        aaa(Total) = Doc_Reader.Attributes("ID").Value
-                        bbb(Total) = Doc_Reader.SelectSingleNode("JobName").InnerText
+                        ReDim Preserve JobIDs(Total)
+                        ReDim Preserve JobNames(Total)
+                        ReDim Preserve JobPasses(Total)
+                        ReDim Preserve JobDefaults(Total)
+                        JobIDs(Total) = Doc_Reader.Attributes("ID").Value
+                        JobNames(Total) = Doc_Reader.SelectSingleNode("JobName").InnerText
                         ' Old values are decrypted with the current password and re-encrypted
                         ' further down with strNewPass.
-                        ccc(Total) = EncDec.DecryptString128Bit(Trim(Doc_Reader.SelectSingleNode("Pass").InnerXml), strCurrentPass & SECRET_KEY)
-                        ddd(Total) = Doc_Reader.SelectSingleNode("Default").InnerXml
+                        JobPasses(Total) = EncDec.DecryptString128Bit(Trim(Doc_Reader.SelectSingleNode("Pass").InnerXml), strCurrentPass & SECRET_KEY)
+                        JobDefaults(Total) = Doc_Reader.SelectSingleNode("Default").InnerXml
                     End If
                 Next
                 'create a temporary xmltemp file
-                Dim xmlTW As New Xml.XmlTextWriter(Name3, Nothing)
+                Dim xmlTW As New Xml.XmlTextWriter(TempFile, Nothing)
                 With xmlTW
                     .Indentation = 4
                     .IndentChar = " "
@@ -564,14 +564,14 @@ Public Class clsXML
                     .Close()
                 End With
                 'then add every job name and job pass into new created xmltemp file
-                If aaa.GetUpperBound(0) > 0 Then
-                    For i = 1 To aaa.GetUpperBound(0)
-                        XmlInfo.JobID = CInt(aaa(i))
-                        XmlInfo.JobName = bbb(i)
-                        XmlInfo.JobPass = ccc(i)
-                        XmlInfo.JobDefault = CInt(ddd(i))
+                If JobIDs.GetUpperBound(0) > 0 Then
+                    For i = 1 To JobIDs.GetUpperBound(0)
+                        XmlInfo.JobID = CInt(JobIDs(i))
+                        XmlInfo.JobName = JobNames(i)
+                        XmlInfo.JobPass = JobPasses(i)
+                        XmlInfo.JobDefault = CInt(JobDefaults(i))
                         Dim Docs As New System.Xml.XmlDocument
-                        Docs.Load(Name3)
+                        Docs.Load(TempFile)
                         Dim Doc_Parent As Xml.XmlElement = Docs.CreateElement("Job")
                         Dim Doc_Attr As Xml.XmlAttribute = Docs.CreateAttribute("ID")
                         Doc_Attr.Value = CStr(XmlInfo.JobID)
@@ -588,14 +588,14 @@ Public Class clsXML
                         End With
                         With Docs
                             .PreserveWhitespace = True
-                            .Save(Name3)
+                            .Save(TempFile)
                         End With
                     Next
                 End If
 
                 'then rename the old file and give the new file the main file name
                 FileSystem.Rename(FileName, FileName & "qwe")
-                FileSystem.Rename(FileName3, FileName)
+                FileSystem.Rename(TempFileName, FileName)
 
                 'test if complete, then wipe the old xml file
                 If FileExists(FileName) And FileExists(FileName & "qwe") Then
