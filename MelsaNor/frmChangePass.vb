@@ -24,18 +24,18 @@ Public Class frmChangePass
     Private Sub cmdOK_Click(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles cmdOK.Click
         Dim bpFile As String = System.AppDomain.CurrentDomain.BaseDirectory & "bp.dat"
         If DigestStrToHexStr(SECRET_KEY & Trim(txtcurrent.Text)) <> System.IO.File.ReadAllText(bpFile).Trim() Then
-            MsgBox(LoadAString(514), MsgBoxStyle.Information, LoadAString(&H134))
+            MsgBox(LoadAString(514), MsgBoxStyle.Information, LoadAString(308))
             txtcurrent.Text = ""
             txtcurrent.Focus()
             Exit Sub
         End If
         If Len(Trim(txtpass0.Text)) < 8 Then
-            MsgBox(LoadAString(506), MsgBoxStyle.Information + MsgBoxStyle.OkOnly, LoadAString(&H132))
+            MsgBox(LoadAString(506), MsgBoxStyle.Information + MsgBoxStyle.OkOnly, LoadAString(306))
             txtpass0.Focus()
             Exit Sub
         End If
         If Trim(txtpass0.Text) <> Trim(txtpass1.Text) Then
-            MsgBox(LoadAString(508), MsgBoxStyle.Information + MsgBoxStyle.OkOnly, LoadAString(&H133))
+            MsgBox(LoadAString(508), MsgBoxStyle.Information + MsgBoxStyle.OkOnly, LoadAString(307))
             txtpass1.Focus()
             Exit Sub
         End If

@@ -21,11 +21,11 @@ Public Class frmLogin
     End Sub
     Private Sub LoadCaption()
         Try
-            If Trim(LoadAString(&H12E)) <> "" Then
-                Me.Text = LoadAString(&H12E)
+            If Trim(LoadAString(302)) <> "" Then
+                Me.Text = LoadAString(302)
             End If
-            If Trim(LoadAString(&H130)) <> "" Then
-                tabControl1.Controls(0).Text = LoadAString(&H130)
+            If Trim(LoadAString(304)) <> "" Then
+                tabControl1.Controls(0).Text = LoadAString(304)
             End If
             If Trim(LoadAString(501)) <> "" Then
                 lbpass.Text = LoadAString(501)
@@ -45,11 +45,11 @@ Public Class frmLogin
             If Trim(LoadAString(102)) <> "" Then
                 cmdApply.Text = LoadAString(102)
             End If
-            If Trim(LoadAString(&H65)) <> "" Then
-                cmdCancel.Text = LoadAString(&H65)
+            If Trim(LoadAString(101)) <> "" Then
+                cmdCancel.Text = LoadAString(101)
             End If
-            If Trim(LoadAString(&H65)) <> "" Then
-                cmdCancel1.Text = LoadAString(&H65)
+            If Trim(LoadAString(101)) <> "" Then
+                cmdCancel1.Text = LoadAString(101)
             End If
             Dim exceptFonts(-1) As String
             Select Case szLangid
@@ -79,17 +79,17 @@ Public Class frmLogin
 
             If FileExists(System.AppDomain.CurrentDomain.BaseDirectory & "bp.dat") = False Then
                 If Len(Trim(txtpass0.Text)) < 8 Then
-                    MsgBox(LoadAString(506), MsgBoxStyle.Information + MsgBoxStyle.OkOnly, LoadAString(&H132))
+                    MsgBox(LoadAString(506), MsgBoxStyle.Information + MsgBoxStyle.OkOnly, LoadAString(306))
                     txtpass0.Focus()
                     Exit Sub
                 End If
                 If Trim(txtpass0.Text) = "" Then
-                    MsgBox(LoadAString(507), MsgBoxStyle.Information + MsgBoxStyle.OkOnly, LoadAString(&H133))
+                    MsgBox(LoadAString(507), MsgBoxStyle.Information + MsgBoxStyle.OkOnly, LoadAString(307))
                     txtpass0.Focus()
                     Exit Sub
                 End If
                 If Trim(txtpass0.Text) <> Trim(txtpass1.Text) Then
-                    MsgBox(LoadAString(508), MsgBoxStyle.Information + MsgBoxStyle.OkOnly, LoadAString(&H133))
+                    MsgBox(LoadAString(508), MsgBoxStyle.Information + MsgBoxStyle.OkOnly, LoadAString(307))
                     txtpass1.Focus()
                     Exit Sub
 
@@ -105,22 +105,22 @@ Public Class frmLogin
 
             Else
                 Dim iResponse As Integer
-                iResponse = MsgBox(Replace(LoadAString(515), "%username", szUserName, 1, -1, CompareMethod.Text), MsgBoxStyle.OkCancel + MsgBoxStyle.Question + MsgBoxStyle.DefaultButton2, LoadAString(&H130))
+                iResponse = MsgBox(Replace(LoadAString(515), "%username", szUserName, 1, -1, CompareMethod.Text), MsgBoxStyle.OkCancel + MsgBoxStyle.Question + MsgBoxStyle.DefaultButton2, LoadAString(304))
                 If iResponse = MsgBoxResult.Cancel Then
                     Exit Sub
                 End If
                 If Len(Trim(txtpass0.Text)) < 8 Then
-                    MsgBox(LoadAString(506), MsgBoxStyle.Information + MsgBoxStyle.OkOnly, LoadAString(&H132))
+                    MsgBox(LoadAString(506), MsgBoxStyle.Information + MsgBoxStyle.OkOnly, LoadAString(306))
                     txtpass0.Focus()
                     Exit Sub
                 End If
                 If Trim(txtpass0.Text) = "" Then
-                    MsgBox(LoadAString(507), MsgBoxStyle.Information + MsgBoxStyle.OkOnly, LoadAString(&H133))
+                    MsgBox(LoadAString(507), MsgBoxStyle.Information + MsgBoxStyle.OkOnly, LoadAString(307))
                     txtpass0.Focus()
                     Exit Sub
                 End If
                 If Trim(txtpass0.Text) <> Trim(txtpass1.Text) Then
-                    MsgBox(LoadAString(508), MsgBoxStyle.Information + MsgBoxStyle.OkOnly, LoadAString(&H133))
+                    MsgBox(LoadAString(508), MsgBoxStyle.Information + MsgBoxStyle.OkOnly, LoadAString(307))
                     txtpass1.Focus()
                     Exit Sub
                 End If
@@ -135,7 +135,7 @@ Public Class frmLogin
 
             If FileExists(System.AppDomain.CurrentDomain.BaseDirectory & "bp.dat") = False Then
                 If Trim(txtpass0.Text) = "" Then
-                    MsgBox(LoadAString(510), MsgBoxStyle.Information + MsgBoxStyle.OkOnly, LoadAString(&H133))
+                    MsgBox(LoadAString(510), MsgBoxStyle.Information + MsgBoxStyle.OkOnly, LoadAString(307))
                     txtpass0.Focus()
                     Exit Sub
                 End If
@@ -172,7 +172,7 @@ Public Class frmLogin
             Dim sContent As String
             Cursor = Cursors.WaitCursor
             If FileExists(System.AppDomain.CurrentDomain.BaseDirectory & "bp.dat") = False Then
-                MsgBox(LoadAString(513), MsgBoxStyle.Information, LoadAString(&H135))
+                MsgBox(LoadAString(513), MsgBoxStyle.Information, LoadAString(309))
                 tabControl1.Visible = True
                 Panel1.Visible = False
             Else
@@ -194,7 +194,7 @@ Public Class frmLogin
                     frm_DropZone.Show()
                     frm_DropZone.Activate()
                 Else
-                    MsgBox(LoadAString(514), MsgBoxStyle.Information, LoadAString(&H134))
+                    MsgBox(LoadAString(514), MsgBoxStyle.Information, LoadAString(308))
 
                     txtpass.Text = ""
                     txtpass.Focus()
