@@ -250,10 +250,10 @@ Public Class clsXML
                         ListViewItem_Share.SubItems.Add(EncDec.DecryptString128Bit(Trim(Doc_Reader.SelectSingleNode("Pass").InnerXml), myPassForShare & SECRET_KEY))
                         ListViewItem_Share.SubItems.Add(Doc_Reader.Attributes("ID").Value)
                         If Doc_Reader.SelectSingleNode("Default").InnerXml = "1" Then
-                            ListViewItem_Share.SubItems.Add(CStr(1))
+                            ListViewItem_Share.SubItems.Add("1")
                             ListViewItem_Share.ForeColor = Color.Green
                         Else
-                            ListViewItem_Share.SubItems.Add(CStr(0))
+                            ListViewItem_Share.SubItems.Add("0")
                         End If
                         LV.Items.AddRange(New ListViewItem() {ListViewItem_Share})
                     End If

@@ -88,8 +88,8 @@ Public Class frmDropZone
     Private Sub frmDropZone_SizeChanged(ByVal sender As Object, ByVal e As System.EventArgs) Handles MyBase.SizeChanged
         If (lvwEncDec.Columns.Count > 0) Then
             lvwEncDec.Columns.Item(0).Width = CInt(lvwEncDec.Width / 2 - 25)
-            lvwEncDec.Columns.Item(1).Width = CInt((lvwEncDec.Width / 10 * 1.5))
-            lvwEncDec.Columns.Item(2).Width = CInt((lvwEncDec.Width / 10 * 1.5))
+            lvwEncDec.Columns.Item(1).Width = CInt(lvwEncDec.Width / 10 * 1.5)
+            lvwEncDec.Columns.Item(2).Width = CInt(lvwEncDec.Width / 10 * 1.5)
             lvwEncDec.Columns.Item(3).Width = CInt((lvwEncDec.Width / 5))
         End If
     End Sub
@@ -211,7 +211,6 @@ Public Class frmDropZone
             Exit Sub
         End If
         Dim myDialog As FolderBrowserDialog = New FolderBrowserDialog()
-        Dim result As DialogResult
 
         With myDialog
 
@@ -365,8 +364,6 @@ Public Class frmDropZone
 
         Try
 
-            Dim bStart As Boolean
-            bStart = False
             Dim b As Button
             b = CType(sender, Button)
 
@@ -677,9 +674,7 @@ Public Class frmDropZone
     End Function
 
     Private Function lvwEncDec_Insert(ByVal File_Name As String, Optional ByVal cbo As Boolean = True) As Boolean
-        Dim isInsert As Boolean
         Dim myFileInfo As FileInfo = New FileInfo(File_Name)
-        Dim j As IntPtr
         Dim icn As System.Drawing.Icon
 
         ' File Information
@@ -696,61 +691,51 @@ Public Class frmDropZone
             If boolTrial Then
                 If myFileInfo.Length > 102400 Then
                     MsgBox(LoadAString(556), MsgBoxStyle.Exclamation, LoadAString(316))
-                    isInsert = False
                     Exit Function
                 ElseIf lvwEncDec.Items.Count > 4 Then
                     MsgBox(LoadAString(564), MsgBoxStyle.Exclamation, LoadAString(316))
-                    isInsert = False
                     Exit Function
                 End If
             End If
 
 
             If IsDuplicate(File_Name) Then
-                isInsert = False
                 Exit Function
             End If
 
             If Len(File_Name) > 253 Then
                 MsgBox(LoadAString(568), MsgBoxStyle.Exclamation, LoadAString(300))
-                isInsert = False
                 Exit Function
             End If
 
             If IsCabFileType(File_Name) Then
                 MsgBox(LoadAString(560), MsgBoxStyle.Exclamation, LoadAString(300))
-                isInsert = False
                 Exit Function
             End If
 
             If IsEncFileType(File_Name) Then
                 MsgBox(LoadAString(567), MsgBoxStyle.Exclamation, LoadAString(300))
 
-                isInsert = False
                 Exit Function
             End If
 
             If IsDriveLetter(File_Name) Then
                 MsgBox(LoadAString(549), MsgBoxStyle.Exclamation, LoadAString(300))
-                isInsert = False
                 Exit Function
             End If
 
             If IsProgramFolder(File_Name) Then
                 MsgBox(LoadAString(549), MsgBoxStyle.Exclamation, LoadAString(300))
-                isInsert = False
                 Exit Function
             End If
 
             If IsWindowFolder(File_Name) Then
                 MsgBox(LoadAString(549), MsgBoxStyle.Exclamation, LoadAString(300))
-                isInsert = False
                 Exit Function
             End If
 
             If (InStr(1, File_Name, "?", CompareMethod.Text) <> 0) And (FileExists(File_Name) = False) Then
                 MsgBox(LoadAString(548), MsgBoxStyle.Exclamation, LoadAString(300))
-                isInsert = False
                 Exit Function
             End If
 
@@ -760,12 +745,10 @@ Public Class frmDropZone
                 ((Directory.GetDirectoryRoot(Application.StartupPath) & "Launchpad.exe").ToUpper = File_Name.ToUpper) Or _
                 ((Directory.GetDirectoryRoot(Application.StartupPath) & "Program").ToUpper = Microsoft.VisualBasic.Left(File_Name, Len(Directory.GetDirectoryRoot(Application.StartupPath) & "Program")).ToUpper) Then
                 MsgBox(LoadAString(549), MsgBoxStyle.Exclamation, LoadAString(300))
-                isInsert = False
                 Exit Function
             End If
 
-            Dim strFileName As String = Convert.ToString(myFileInfo.FullName)
-            j = SHGetFileInfo(strFileName, 0, tFileInfo, Marshal.SizeOf(tFileInfo), SHGFI_ICON Or SHGFI_SMALLICON)
+            SHGetFileInfo(myFileInfo.FullName, 0, tFileInfo, Marshal.SizeOf(tFileInfo), SHGFI_ICON Or SHGFI_SMALLICON)
             icn = System.Drawing.Icon.FromHandle(tFileInfo.hIcon)
             ImageList1.Images.Add(icn)
 
@@ -1060,7 +1043,6 @@ Public Class frmDropZone
     End Sub
 
     Private Sub CMenuClick(ByVal sender As Object, ByVal e As System.EventArgs)
-        Dim i As Integer
         Dim mnu As MenuItem
         mnu = CType(sender, MenuItem)
 

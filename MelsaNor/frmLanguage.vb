@@ -16,20 +16,11 @@ Public Class frmLanguage
         ' still listed.
         On Error Resume Next
         Dim szFile As String
-        Dim lFiles As Integer
-        Dim i As Integer
-        Dim szFileName As String
-        Dim szFilePath As String
-        szFilePath = Application.StartupPath
-
 
         Dim Files As String() = Directory.GetFiles(Application.StartupPath, "lang*.resx")
 
-        lFiles = 0
         For Each szFile In Files
-            cblcid.Items.Add((ModLoadResLicense.Load999String(szFile)))
-            lFiles = lFiles + 1
-
+            cblcid.Items.Add(ModLoadResLicense.Load999String(szFile))
         Next
     End Sub
 
@@ -78,10 +69,10 @@ L0:
 
         'Check if  new language exist
 
-        If FileExists((Application.StartupPath & "\" & "langfile" & slcid) & ".resx") = True Then
+        If FileExists(Application.StartupPath & "\" & "langfile" & slcid & ".resx") = True Then
             ' The choice is stored only when that file exists, but the confirmation below is shown
             ' in either case.
-            szLangid = (slcid)
+            szLangid = slcid
             ModIniFile.SetLanguage(slcid)
         End If
 
