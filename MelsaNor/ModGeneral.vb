@@ -90,7 +90,7 @@ Module ModGeneral
         Dim fi As New FileInfo(FileName)
         MsgBox("Name: " & fi.Name & vbCrLf & _
                "Folder: " & fi.DirectoryName & vbCrLf & _
-               "Type: " & frm_DropZone.GetFileExt(fi.FullName) & vbCrLf & _
+               "Type: " & frm_DropZone.GetFileType(fi.FullName) & vbCrLf & _
                "Size: " & Format(fi.Length, "#,##0") & " bytes" & vbCrLf & _
                "Created: " & Format(fi.CreationTime, "yyyy-MM-dd HH:mm:ss") & vbCrLf & _
                "Modified: " & Format(fi.LastWriteTime, "yyyy-MM-dd HH:mm:ss") & vbCrLf & _

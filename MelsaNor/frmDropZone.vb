@@ -168,7 +168,7 @@ Public Class frmDropZone
 
     Private Sub Open_Files()
         Dim myDialog As OpenFileDialog = New OpenFileDialog()
-        Dim tmpFolder As String
+        Dim tmpFile As String
 
         With myDialog
             If Temp_File = "" Then
@@ -184,9 +184,9 @@ Public Class frmDropZone
 
 
             If .ShowDialog() = DialogResult.OK Then
-                For Each tmpFolder In .FileNames
-                    Temp_File = tmpFolder
-                    lvwEncDec_Insert(tmpFolder)
+                For Each tmpFile In .FileNames
+                    Temp_File = tmpFile
+                    lvwEncDec_Insert(tmpFile)
                 Next
 
             End If
@@ -587,9 +587,9 @@ Public Class frmDropZone
     End Function
 
 
-    Public Function GetFileExt(ByVal SubKey As String) As String
+    Public Function GetFileType(ByVal FileName As String) As String
         Dim tFileInfo As SHFILEINFO = New SHFILEINFO()
-        SHGetFileInfo(SubKey, 0, tFileInfo, Marshal.SizeOf(tFileInfo), _
+        SHGetFileInfo(FileName, 0, tFileInfo, Marshal.SizeOf(tFileInfo), _
          SH_TYPENAME)
         Return TrimNull(tFileInfo.szTypeName)
     End Function
@@ -759,7 +759,7 @@ Public Class frmDropZone
                 FileItem.SubItems.Add(LoadAString(118))
                 FileItem.ForeColor = Color.Blue
             Else
-                FileItem.SubItems.Add(GetFileExt(myFileInfo.FullName))
+                FileItem.SubItems.Add(GetFileType(myFileInfo.FullName))
 
                 FileItem.ForeColor = Color.Black
             End If
