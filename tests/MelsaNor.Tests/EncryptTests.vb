@@ -2,7 +2,7 @@ Public Class EncryptTests
     Inherits DropZoneTest
 
     <Fact>
-    Public Sub Job15_StartEncryptsAndDecryptsWithTheLoginPassphrase()
+    Public Sub StartEncryptsAndDecryptsWithTheLoginPassphrase()
         Dim plain As String = MakeFile("a.txt", "secret text")
         Add(plain)
         Assert.Equal("ok Encrypt a.txt.enx", Start())
@@ -36,7 +36,7 @@ Public Class EncryptTests
     End Sub
 
     <Fact>
-    Public Sub Job15_AFileOfAnotherPassphraseFailsAndStays()
+    Public Sub AFileOfAnotherPassphraseFailsAndStays()
         Dim plain As String = MakeFile("a.txt", "secret text")
         Add(plain)
         Start()
@@ -51,7 +51,7 @@ Public Class EncryptTests
     End Sub
 
     <Fact>
-    Public Sub Job16_ShareMenuEncryptsWithTheChosenEntry()
+    Public Sub ShareMenuEncryptsWithTheChosenEntry()
         Run(Sub() CallPrivate(frm_DropZone, "btnShare_MouseDown", frm_DropZone.btnShare, New MouseEventArgs(MouseButtons.Left, 1, 0, 0, 0)))
         Assert.Equal({LoadAString(587)}, Messages)
 
@@ -78,7 +78,7 @@ Public Class EncryptTests
     End Sub
 
     <Fact>
-    Public Sub Job16_AnEntryOfAnotherLoginPassphraseStaysHiddenAndTheChosenOneRuns()
+    Public Sub AnEntryOfAnotherLoginPassphraseStaysHiddenAndTheChosenOneRuns()
         Dim login As String = myPassForShare
         Dim store As New clsXML
         store.XmlCreate()
@@ -102,7 +102,7 @@ Public Class EncryptTests
     End Sub
 
     <Fact>
-    Public Sub Job17_ResultsWindowOpensOnFailuresAndClosesBackToAnEmptyList()
+    Public Sub ResultsWindowOpensOnFailuresAndClosesBackToAnEmptyList()
         Dim plain As String = MakeFile("a.txt", "plain")
         Add(plain)
         Add(MakeFile("b.txt.enx", "not encrypted at all"))

@@ -15,7 +15,7 @@ Public Class FileListTests
     End Sub
 
     <Fact>
-    Public Sub Job6_AddFileShowsRowsAndRefusesWhatItMust()
+    Public Sub AddFileShowsRowsAndRefusesWhatItMust()
         Dim plain As String = MakeFile("a.txt", "hello world")
         Dim sealed As String = MakeFile("b.doc.enx", "x")
         Run(Sub() frm_DropZone.btnAddFile.PerformClick(), , Sub(f) If f.GetType.Name = "DialogForm" Then ChooseInDialog(f, plain))
@@ -36,7 +36,7 @@ Public Class FileListTests
     End Sub
 
     <Fact>
-    Public Sub Job27_TrialMarkAndLimits()
+    Public Sub TrialMarkAndLimits()
         Assert.Equal("MelsaNor my.encoder (Trial Version)", frm_DropZone.Text)
         Run(Sub()
                 Add(MakeFile("big.txt", New String("x"c, 102401)))
@@ -60,7 +60,7 @@ Public Class FileListTests
     End Sub
 
     <Fact>
-    Public Sub Job9_RemoveByButtonMenuAndDeleteKey()
+    Public Sub RemoveByButtonMenuAndDeleteKey()
         For Each name As String In {"a.txt", "b.txt", "c.txt", "d.txt"}
             Add(MakeFile(name, name))
         Next
@@ -75,7 +75,7 @@ Public Class FileListTests
     End Sub
 
     <Fact>
-    Public Sub Job10_FilterShowsAllPlainOrEncryptedFiles()
+    Public Sub FilterShowsAllPlainOrEncryptedFiles()
         Add(MakeFile("a.txt", "a"))
         Add(MakeFile("b.txt.enx", "b"))
         Dim shown As New List(Of String)
@@ -89,7 +89,7 @@ Public Class FileListTests
     End Sub
 
     <Fact>
-    Public Sub Job11_ColumnHeadersSortAndSizeSortsBySize()
+    Public Sub ColumnHeadersSortAndSizeSortsBySize()
         Add(MakeFile("a.txt", New String("x"c, 1000)))
         Add(MakeFile("b.txt", New String("x"c, 20)))
         Add(MakeFile("c.txt", New String("x"c, 300)))
@@ -102,7 +102,7 @@ Public Class FileListTests
     End Sub
 
     <Fact>
-    Public Sub Job12_CtrlASelectsAll()
+    Public Sub CtrlASelectsAll()
         Add(MakeFile("a.txt", "a"))
         Add(MakeFile("b.txt", "b"))
         CallPrivate(frm_DropZone, "lvwEncDec_KeyUp", frm_DropZone.lvwEncDec, New KeyEventArgs(Keys.A Or Keys.Control))
@@ -110,7 +110,7 @@ Public Class FileListTests
     End Sub
 
     <Fact>
-    Public Sub Job14_PropertiesOfTheOneSelectedFile()
+    Public Sub PropertiesOfTheOneSelectedFile()
         Add(MakeFile("a.txt", "hello world"))
         Add(MakeFile("b.txt", "b"))
         Run(Sub() frm_DropZone.mnuPro.PerformClick())

@@ -26,7 +26,7 @@ Public Class HelpTests
     End Sub
 
     <Fact>
-    Public Sub Job24_CheckUpdatesSaysCurrentOrShowsTheNewVersion()
+    Public Sub CheckUpdatesSaysCurrentOrShowsTheNewVersion()
         WithServer("1.0.0", Sub() Run(Sub() frm_DropZone.mnuHelpCheck.PerformClick()))
         Assert.Equal({"You have the latest version of MelsaNor my.encoder."}, Messages)
 
@@ -37,13 +37,13 @@ Public Class HelpTests
     End Sub
 
     <Fact>
-    Public Sub Job24_CheckUpdatesWithoutTheServerSaysSo()
+    Public Sub CheckUpdatesWithoutTheServerSaysSo()
         Run(Sub() frm_DropZone.mnuHelpCheck.PerformClick())
         Assert.Equal({"Failure connecting to internet or webserver. HTTP response code: "}, Messages)
     End Sub
 
     <Fact>
-    Public Sub Job26_TheLicenceServerRefusesAndTheProgramStaysATrial()
+    Public Sub TheLicenceServerRefusesAndTheProgramStaysATrial()
         Dim signIn As frmSignIn = Nothing
         Run(Sub() frm_DropZone.mnuLicenseEnter.PerformClick(), , Sub(f)
                                                                      If TypeOf f Is frmSignIn Then
@@ -64,7 +64,7 @@ Public Class HelpTests
     End Sub
 
     <Fact>
-    Public Sub Job22_HelpDocumentsFallBackToEnglishOrSaySoWhenMissing()
+    Public Sub HelpDocumentsFallBackToEnglishOrSaySoWhenMissing()
         szLangid = "0407"
         Run(Sub()
                 frm_DropZone.mnuHelpWhat.PerformClick()
@@ -82,7 +82,7 @@ Public Class HelpTests
     End Sub
 
     <Fact>
-    Public Sub Job25_AboutShowsTheProductAndVersion()
+    Public Sub AboutShowsTheProductAndVersion()
         Dim about As String = ""
         Run(Sub() frm_DropZone.mnuHelpAbout.PerformClick(), , Sub(f)
                                                                   If TypeOf f Is frmAbout Then
@@ -96,7 +96,7 @@ End Class
 
 Public Class WipeTests
     <Fact>
-    Public Sub Job29_WipeDeletesAReadOnlyFileAndRefusesAMissingOne()
+    Public Sub WipeDeletesAReadOnlyFileAndRefusesAMissingOne()
         Dim victim As String = Path.Combine(Path.GetTempPath(), "melsanor-wipe.txt")
         File.WriteAllText(victim, New String("x"c, 250))
         File.SetAttributes(victim, FileAttributes.ReadOnly)

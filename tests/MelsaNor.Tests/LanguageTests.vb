@@ -2,7 +2,7 @@ Public Class LanguageTests
     Inherits ProgramTest
 
     <Fact>
-    Public Sub Job21_ChosenLanguageIsSavedAndReadAtTheNextStart()
+    Public Sub ChosenLanguageIsSavedAndReadAtTheNextStart()
         File.WriteAllText(Path.Combine(Dir, "langfile0407.resx"), "<root><data name=""999""><value>0407 Deutsch</value></data><data name=""A105""><value>Datei hinzufügen</value></data></root>")
         Assert.Equal("Add File", LoadAString(105))
         Dim lang As New frmLanguage

@@ -8,7 +8,7 @@ Public Class PassphraseTests
     End Property
 
     <Fact>
-    Public Sub Job2_FirstRunMakesThePassphraseAfterItsChecks()
+    Public Sub FirstRunMakesThePassphraseAfterItsChecks()
         Dim login As New frmLogin
         Run(Sub() login.Show())
         Assert.True(login.tabControl1.Visible)
@@ -23,7 +23,7 @@ Public Class PassphraseTests
     End Sub
 
     <Fact>
-    Public Sub Job3_LoginOpensTheMainWindowOnlyForTheRightPassphrase()
+    Public Sub LoginOpensTheMainWindowOnlyForTheRightPassphrase()
         File.WriteAllText(Path.Combine(Dir, "bp.dat"), DigestStrToHexStr(SECRET_KEY & "rightpass1") & vbCrLf)
         Dim login As New frmLogin
         login.Show()
@@ -39,7 +39,7 @@ Public Class PassphraseTests
     End Sub
 
     <Fact>
-    Public Sub Job4_ManagePassphraseResetsItOnlyAfterTheConfirmation()
+    Public Sub ManagePassphraseResetsItOnlyAfterTheConfirmation()
         File.WriteAllText(Path.Combine(Dir, "bp.dat"), DigestStrToHexStr(SECRET_KEY & "rightpass1"))
         Dim login As New frmLogin
         login.Show()
@@ -55,7 +55,7 @@ Public Class PassphraseTests
     End Sub
 
     <Fact>
-    Public Sub Job5_CancelEscapeAndFileExitEndTheProgram()
+    Public Sub CancelEscapeAndFileExitEndTheProgram()
         File.WriteAllText(Path.Combine(Dir, "bp.dat"), DigestStrToHexStr(SECRET_KEY & "rightpass1"))
         Run(AddressOf ModGeneral.Main, , Sub(f) If TypeOf f Is frmLogin Then CType(f, frmLogin).cmdCancel.PerformClick())
         Run(AddressOf ModGeneral.Main, , Sub(f) If TypeOf f Is frmLogin Then CallPrivate(f, "txtpass_KeyDown", f, New KeyEventArgs(Keys.Escape)))
@@ -75,7 +75,7 @@ Public Class ShareStoreTests
     Inherits DropZoneTest
 
     <Fact>
-    Public Sub Job18_ManagerAddsUpdatesAndDeletesEntries()
+    Public Sub ManagerAddsUpdatesAndDeletesEntries()
         Dim mgr As New frmSharePass
         mgr.Show()
         Run(Sub() mgr.cmdAdd.PerformClick())
@@ -111,7 +111,7 @@ Public Class ShareStoreTests
     End Sub
 
     <Fact>
-    Public Sub Job18_EntriesOfAnotherLoginPassphraseStayHidden()
+    Public Sub EntriesOfAnotherLoginPassphraseStayHidden()
         Dim store As New clsXML
         store.XmlCreate()
         store.XmlAdd(New clsXML.XmlInfo With {.JobID = 1, .JobName = "mine", .JobPass = "minepass1"})
@@ -123,7 +123,7 @@ Public Class ShareStoreTests
     End Sub
 
     <Fact>
-    Public Sub Job19_ChangePassphraseReEncryptsTheStore()
+    Public Sub ChangePassphraseReEncryptsTheStore()
         Dim store As New clsXML
         store.XmlCreate()
         store.XmlAdd(New clsXML.XmlInfo With {.JobID = 1, .JobName = "R&D team", .JobPass = "teampass1"})
@@ -164,7 +164,7 @@ Public Class MigrationTests
     Inherits ProgramTest
 
     <Fact>
-    Public Sub Job20_AnOldShareFileMovesIntoTheStoreAndIsWiped()
+    Public Sub AnOldShareFileMovesIntoTheStoreAndIsWiped()
         Dim old As String = Path.Combine(Dir, "sharepass.xml")
         File.WriteAllText(old, "<my.Encoder><Job ID=""7""><JobName>R&amp;D old</JobName><Pass>" & New clsEncDecString().EncryptString128Bit("oldpass12", SECRET_KEY) & "</Pass><Default>1</Default></Job></my.Encoder>")
         LogIn("loginpass1")

@@ -2,7 +2,7 @@ Public Class StartTests
     Inherits ProgramTest
 
     <Fact>
-    Public Sub Job1_SubMainOpensTheLoginWindowWithItsCaptions()
+    Public Sub SubMainOpensTheLoginWindowWithItsCaptions()
         Dim captions As String = ""
         Run(AddressOf ModGeneral.Main, , Sub(f)
                                            Dim login As frmLogin = TryCast(f, frmLogin)
