@@ -90,7 +90,7 @@ Public Class frmDropZone
             lvwEncDec.Columns.Item(0).Width = CInt(lvwEncDec.Width / 2 - 25)
             lvwEncDec.Columns.Item(1).Width = CInt(lvwEncDec.Width / 10 * 1.5)
             lvwEncDec.Columns.Item(2).Width = CInt(lvwEncDec.Width / 10 * 1.5)
-            lvwEncDec.Columns.Item(3).Width = CInt((lvwEncDec.Width / 5))
+            lvwEncDec.Columns.Item(3).Width = CInt(lvwEncDec.Width / 5)
         End If
     End Sub
 
